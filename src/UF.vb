@@ -1,9 +1,18 @@
 Module UF
 
+    Private runningLock As IO.FileStream
+
     Function initialization_UFRAMEWORK(ByVal form As Form) As Boolean
-        ' True when another copy of this program is already running.
-        Dim thisProcess As Process = Process.GetCurrentProcess()
-        Return Process.GetProcessesByName(thisProcess.ProcessName).Length > 1
+        ' True when another copy of this program is already running: that copy holds the lock on
+        ' this file until it ends. (Mono names other processes "mono", so their names can't tell.)
+        initialization_APP()
+        Try
+            runningLock = New IO.FileStream(prefsFolder() & "\running", IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+            runningLock.Lock(0, 1)
+        Catch ex As IO.IOException
+            Return True
+        End Try
+        Return False
     End Function
 
     Sub initialization_APP()
