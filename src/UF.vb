@@ -4,7 +4,7 @@ Module UF
 
     Function initialization_UFRAMEWORK(ByVal form As Form) As Boolean
         ' True when another copy of this program is already running: that copy holds the lock on
-        ' this file until it ends. (Mono names other processes "mono", so their names can't tell.)
+        ' this file until it ends. (Under Mono other copies carry mono's process name, not ours.)
         initialization_APP()
         Try
             runningLock = New IO.FileStream(prefsFolder() & "\running", IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)

@@ -9,7 +9,7 @@ Public Class JobTests
         Assert.True(File.Exists(Path.Combine(Storage, "Desktop.ini")))
         Assert.True(Directory.Exists(Path.Combine(Storage, "X")))
         Assert.Matches("^vihidi \d+\.\d+\.\d+\.\d+$", f.Text)
-        Assert.Equal(16, f.Icon.Width)
+        Assert.NotSame(New Form().Icon, f.Icon)
         Assert.True(f.ZPanel2.Visible)
         Assert.False(f.ZPanel1.Visible Or f.ZPanel3.Visible Or f.ZPanel4.Visible)
         Assert.Equal(f.ZPanel2.Size, f.ClientSize)
