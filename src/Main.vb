@@ -151,7 +151,7 @@ Public Class Main
                     MsgBox("First password does not match the second one.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, perAppOnly.SoftwareTitle)
                     Exit Sub
                 End If
-                writeINI("Main", "P", pass1.Text, SD_Folder & "\ini")
+                If pass1.Text <> readINI("Main", "P", SD_Folder & "\ini", "") Then writeINI("Main", "P", hashPassword(pass1.Text, Guid.NewGuid.ToString("N")), SD_Folder & "\ini")
             Else
                 writeINI("Main", "P", "", SD_Folder & "\ini")
             End If
@@ -229,6 +229,13 @@ Public Class Main
         Return True
     End Function
 
+    'The password is kept as its salt and PBKDF2 hash, never in plain text.
+    Private Function hashPassword(ByVal password As String, ByVal salt As String) As String
+        Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(password, System.Text.Encoding.UTF8.GetBytes(salt), 100000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return salt & ":" & Convert.ToBase64String(kdf.GetBytes(32))
+        End Using
+    End Function
+
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         'CREATE A DISK
         'CREATE A DISK
@@ -263,7 +270,7 @@ Public Class Main
         If Len(enterPass.Text) < 5 Then Beep() : Exit Sub
 
         Dim pass As String = readINI("Main", "P", SD_Folder & "\ini", "")
-        If enterPass.Text <> pass Then
+        If hashPassword(enterPass.Text, Split(pass, ":")(0)) <> pass Then
             MsgBox("Wrong password. Indeed.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, perAppOnly.SoftwareTitle)
             Exit Sub
         End If

@@ -66,8 +66,9 @@ Module diskOperations
             ssi.CreateNoWindow = True
             ssi.UseShellExecute = False
             ssi.RedirectStandardOutput = True
-            Dim su As Process = Process.Start(ssi)
-            result = su.StandardOutput.ReadToEnd
+            Using su As Process = Process.Start(ssi)
+                result = su.StandardOutput.ReadToEnd
+            End Using
 
         Catch ex As Exception
             MsgBox("ERROR #224. Failed to open external library. " & ex.Message, MsgBoxStyle.Exclamation, SoftwareTitle)

@@ -31,9 +31,13 @@ Public Class JobTests
 
     <Fact>
     Sub LogIn()
-        Directory.CreateDirectory(Storage)
-        writeINI("Main", "P", "secret1", Storage & "\ini")
         Dim f As Main = Started()
+        f.Button1.PerformClick()
+        f.pass1.Text = "secret1"
+        f.pass2.Text = "secret1"
+        f.Button2.PerformClick()
+        Assert.DoesNotContain("secret1", File.ReadAllText(Storage & "\ini"))
+        f = Started()
         Assert.True(f.ZPanel1.Visible)
         f.enterPass.Text = "abc"
         Assert.Null(MessageOf(AddressOf f.Button6.PerformClick))
@@ -41,9 +45,16 @@ Public Class JobTests
         Assert.Equal("Wrong password. Indeed.", MessageOf(AddressOf f.Button6.PerformClick))
         Assert.True(f.ZPanel1.Visible)
         f.enterPass.Text = "secret1"
-        f.Button6.PerformClick()
+        Assert.Null(MessageOf(AddressOf f.Button6.PerformClick))
         Assert.True(f.ZPanel2.Visible)
         Assert.False(f.ZPanel1.Visible)
+
+        ' Saved again unchanged, the password still opens the program.
+        f.Button1.PerformClick()
+        f.Button2.PerformClick()
+        f = Started()
+        f.enterPass.Text = "secret1"
+        Assert.Null(MessageOf(AddressOf f.Button6.PerformClick))
     End Sub
 
     <Fact>
