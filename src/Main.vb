@@ -6,7 +6,7 @@ Public Class Main
     Dim leftOtsup As Integer = 0
     Dim bottomOtstup As Integer = 0
 
-    Private Sub Form4Tests_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Main_Load(sender As Object, e As EventArgs) Handles Me.Load
         'NOTE: the panel contents coordinate system begins from the top left corner of the panel.
         ' The panel location depends on the position of the parent form.
 
