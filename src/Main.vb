@@ -3,8 +3,8 @@ Public Class Main
 
     Dim secretDiskFolderPath As String 'заполняется при старте и по кнопке Save в Preferences
     Dim oldSettings As String 'заполняется по кнопке Settings в ZPanel2
-    Dim leftOtsup As Integer = 0
-    Dim bottomOtstup As Integer = 0
+    Dim leftOffset As Integer = 0
+    Dim bottomOffset As Integer = 0
 
     Private Sub Main_Load(sender As Object, e As EventArgs) Handles Me.Load
         'NOTE: the panel contents coordinate system begins from the top left corner of the panel.
@@ -46,7 +46,7 @@ Public Class Main
         panelZHide(ZPanel3, Me)
         panelZHide(ZPanel4, Me)
         If RadioButton1.Checked = True And Len(readINI("Main", "P", SD_Folder & "\ini", "")) > 0 Then
-            panelZShow(ZPanel1, Me, leftOtsup, bottomOtstup)
+            panelZShow(ZPanel1, Me, leftOffset, bottomOffset)
         Else
             loadZPANEL2()
         End If
@@ -120,7 +120,7 @@ Public Class Main
         'TEXTBOX1
         'TEXTBOX1
         panelZHide(ZPanel2, Me)
-        panelZShow(ZPanel3, Me, leftOtsup, bottomOtstup)
+        panelZShow(ZPanel3, Me, leftOffset, bottomOffset)
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
@@ -191,7 +191,7 @@ Public Class Main
         Dim settings3 As String = prefsGet_String("Main", "Storage", "")
         If oldSettings <> settings3 Then
             panelZHide(ZPanel3, Me)
-            panelZShow(ZPanel4, Me, leftOtsup, bottomOtstup)
+            panelZShow(ZPanel4, Me, leftOffset, bottomOffset)
             Dim opened_p As String = secretDisk_getOpenDisks()
             If Len(opened_p) > 0 Then ' У нас есть открытые диски, закрываем их.
                 Button2.Enabled = False
@@ -242,7 +242,7 @@ Public Class Main
         'CREATE A DISK
         'CREATE A DISK
         panelZHide(ZPanel2, Me)
-        panelZShow(ZPanel4, Me, leftOtsup, bottomOtstup)
+        panelZShow(ZPanel4, Me, leftOffset, bottomOffset)
 
         If secretDisk_openDisk(diskLetterIs, secretDiskFolderPath) = True Then
             MsgBox("The virtual disk has been created.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, perAppOnly.SoftwareTitle)
@@ -258,7 +258,7 @@ Public Class Main
         'CLOSE A DISK
         'CLOSE A DISK
         panelZHide(ZPanel2, Me)
-        panelZShow(ZPanel4, Me, leftOtsup, bottomOtstup)
+        panelZShow(ZPanel4, Me, leftOffset, bottomOffset)
         If secretDisk_closeDisk(diskLetterIs) = True Then
             MsgBox("The disk has been closed successfully.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, perAppOnly.SoftwareTitle)
         End If
@@ -296,7 +296,7 @@ Public Class Main
             status.Text = "Closed, invisible"
         End If
 
-        panelZShow(ZPanel2, Me, leftOtsup, bottomOtstup)
+        panelZShow(ZPanel2, Me, leftOffset, bottomOffset)
 
     End Sub
 
