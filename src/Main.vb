@@ -84,8 +84,8 @@ Public Class Main
 
         'set or clear autostart in registry HKEY_CURRENT_USER
         Try
-            Dim myKey As String = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run", SoftwareTitle & " " & GetProgramFileVersion(Application.ExecutablePath, False) & " Connect Disk", "")
-            If Len(myKey) > 0 Then
+            Dim autostartCommand As String = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run", SoftwareTitle & " " & GetProgramFileVersion(Application.ExecutablePath, False) & " Connect Disk", "")
+            If Len(autostartCommand) > 0 Then
                 CheckBox1.Checked = True
             Else
                 CheckBox1.Checked = False
@@ -188,15 +188,15 @@ Public Class Main
         'dismount and reload path set in setting file
         'dismount and reload path set in setting file
         'dismount and reload path set in setting file
-        Dim settings3 As String = prefsGet_String("Main", "Storage", "")
-        If oldSettings <> settings3 Then
+        Dim newSettings As String = prefsGet_String("Main", "Storage", "")
+        If oldSettings <> newSettings Then
             panelZHide(ZPanel3, Me)
             panelZShow(ZPanel4, Me, leftOffset, bottomOffset)
-            Dim opened_p As String = secretDisk_getOpenDisks()
-            If Len(opened_p) > 0 Then ' У нас есть открытые диски, закрываем их.
+            Dim openDisks As String = secretDisk_getOpenDisks()
+            If Len(openDisks) > 0 Then ' У нас есть открытые диски, закрываем их.
                 Button2.Enabled = False
-                For i As Integer = 1 To Len(opened_p)
-                    secretDisk_closeDisk(Mid(opened_p, i, 1))
+                For i As Integer = 1 To Len(openDisks)
+                    secretDisk_closeDisk(Mid(openDisks, i, 1))
                 Next
                 Button2.Enabled = True
             End If
