@@ -132,7 +132,7 @@ Public Class Main
         'set or clear autostart in registry HKEY_CURRENT_USER
         Dim myKey As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run"
         If CheckBox1.Checked = True Then
-            Microsoft.Win32.Registry.SetValue(myKey, SoftwareTitle & " " & GetProgramFileVersion(Application.ExecutablePath, False) & " Connect Disk", Chr(34) & Application.ExecutablePath & Chr(34) & " connectDisk")
+            Microsoft.Win32.Registry.SetValue(myKey, SoftwareTitle & " " & GetProgramFileVersion(Application.ExecutablePath, False) & " Connect Disk", ControlChars.Quote & Application.ExecutablePath & ControlChars.Quote & " connectDisk")
         Else
             Microsoft.Win32.Registry.SetValue(myKey, SoftwareTitle & " " & GetProgramFileVersion(Application.ExecutablePath, False) & " Connect Disk", "")
         End If
