@@ -28,11 +28,11 @@ Module diskOperations
             Try
                 MkDir(SD_Folder)
 
-                Dim su As New IO.StreamWriter(SD_Folder & "\Desktop.ini",
+                Dim desktopIni As New IO.StreamWriter(SD_Folder & "\Desktop.ini",
                                               False, System.Text.Encoding.ASCII)
-                su.WriteLine("[.ShellClassInfo]")
-                su.WriteLine("CLSID=" & iconGUID)
-                su.Close()
+                desktopIni.WriteLine("[.ShellClassInfo]")
+                desktopIni.WriteLine("CLSID=" & iconGUID)
+                desktopIni.Close()
 
                 ' Windows reads Desktop.ini only when the folder itself carries the System or
                 ' ReadOnly attribute, so both are set.
